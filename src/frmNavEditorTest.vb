@@ -151,27 +151,33 @@ Friend Class frmNavEditorTest
         Me.myNavPad.TextChanged = True
     End Sub
 
-    Private Sub UndoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub UndoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
+        Handles UndoToolStripMenuItem.Click
         Me.TheRichTextBox.Undo()
     End Sub
 
-    Private Sub CutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
+        Handles CutToolStripMenuItem.Click
         Me.TheRichTextBox.Cut()
     End Sub
 
-    Private Sub CopyToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CopyToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
+        Handles CopyToolStripMenuItem.Click
         Me.TheRichTextBox.Copy()
     End Sub
 
-    Private Sub PasteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PasteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
+        Handles PasteToolStripMenuItem.Click
         Me.TheRichTextBox.Paste()
     End Sub
 
-    Private Sub DeleteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Me.TheRichTextBox.SelectedRtf = String.Empty
+    Private Sub DeleteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
+        Handles DeleteToolStripMenuItem.Click
+        Me.TheRichTextBox.SelectedText = String.Empty
     End Sub
 
-    Private Sub SelectAllToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SelectAllToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
+        Handles SelectAllToolStripMenuItem.Click
         Me.TheRichTextBox.SelectAll()
     End Sub
 
