@@ -400,15 +400,15 @@ Public Class LineNumbers_For_RichTextBox
         Dim dy As Integer = box.Top - Me.Top
         Dim widest As Single = 0
 
-        Dim sf As New StringFormat()
+        ' ContentAlignment: the left column is &H1, &H10, &H100, the centre &H2, &H20, &H200; the top row is below &H10, the middle below &H100.
         Dim column As Integer = CInt(mLineNrsAlignment)
-        sf.Alignment = If((column And &H111) <> 0, StringAlignment.Near, If((column And &H222) <> 0, StringAlignment.Center, StringAlignment.Far))
-        sf.LineAlignment = If(column < &H10, StringAlignment.Near, If(column < &H100, StringAlignment.Center, StringAlignment.Far))
-        If Not mLineNrsClippedByItemRectangle Then
-            sf.FormatFlags = StringFormatFlags.NoClip
-        End If
 
-        Using textBrush As New SolidBrush(Me.ForeColor), gridPen As Pen = Me.NewPen(mGridLinesColor, mGridLinesThickness, mGridLinesStyle)
+        Using sf As New StringFormat(), textBrush As New SolidBrush(Me.ForeColor), gridPen As Pen = Me.NewPen(mGridLinesColor, mGridLinesThickness, mGridLinesStyle)
+            sf.Alignment = If((column And &H111) <> 0, StringAlignment.Near, If((column And &H222) <> 0, StringAlignment.Center, StringAlignment.Far))
+            sf.LineAlignment = If(column < &H10, StringAlignment.Near, If(column < &H100, StringAlignment.Center, StringAlignment.Far))
+            If Not mLineNrsClippedByItemRectangle Then
+                sf.FormatFlags = StringFormatFlags.NoClip
+            End If
             Dim top As Integer = box.GetPositionFromCharIndex(box.GetFirstCharIndexFromLine(line)).Y + dy
             Do While line < lineCount AndAlso top < Me.Height
                 Dim bottom As Integer = top + box.Font.Height
