@@ -397,7 +397,6 @@ Public Class LineNumbers_For_RichTextBox
         Dim digits As Integer = If(mLineNrsAsHexadecimal, lineCount.ToString("X"), lineCount.ToString()).Length
         Dim numberFormat As String = If(mLineNrsAsHexadecimal, "X", "D") & If(mLineNrsLeadingZeroes, digits.ToString(), "")
         Dim line As Integer = box.GetLineFromCharIndex(box.GetCharIndexFromPosition(New Point(1, 1)))
-        Dim dy As Integer = box.Top - Me.Top
         Dim widest As Single = 0
 
         ' ContentAlignment: the left column is &H1, &H10, &H100, the centre &H2, &H20, &H200; the top row is below &H10, the middle below &H100.
@@ -409,11 +408,11 @@ Public Class LineNumbers_For_RichTextBox
             If Not mLineNrsClippedByItemRectangle Then
                 sf.FormatFlags = StringFormatFlags.NoClip
             End If
-            Dim top As Integer = box.GetPositionFromCharIndex(box.GetFirstCharIndexFromLine(line)).Y + dy
+            Dim top As Integer = box.GetPositionFromCharIndex(box.GetFirstCharIndexFromLine(line)).Y
             Do While line < lineCount AndAlso top < Me.Height
                 Dim bottom As Integer = top + box.Font.Height
                 If line + 1 < lineCount Then
-                    bottom = box.GetPositionFromCharIndex(box.GetFirstCharIndexFromLine(line + 1)).Y + dy
+                    bottom = box.GetPositionFromCharIndex(box.GetFirstCharIndexFromLine(line + 1)).Y
                 End If
                 Dim number As String = (line + 1).ToString(numberFormat)
                 widest = Math.Max(widest, g.MeasureString(number, Me.Font).Width)
