@@ -28,7 +28,7 @@ Public Interface INavTextEditor
     <DispId(9)> ReadOnly Property DialogResultOk() As Boolean
     ''' <summary>
     ''' The editor sets this on any edit. OK copies the text back only while it is True, and closing
-    ''' asks for confirmation while it is True.
+    ''' other than by OK asks for confirmation while it is True.
     ''' </summary>
     <DispId(10)> Property TextChanged() As Boolean
 

@@ -126,7 +126,8 @@ Friend Class frmNavEditorTest
         ' Form properties are written on every close attempt before the change check, including
         ' attempts the user cancels below.
         myNavPad.WriteFormProperties(Me)
-        If Not Me.myNavPad.TextChanged Then
+        ' Closing by OK asks nothing, since btnOK_Click writes the text back (under Mono right after this).
+        If Not Me.myNavPad.TextChanged OrElse Me.DialogResult = Windows.Forms.DialogResult.OK Then
             Exit Sub
         End If
         ' No is the default button, and answering No keeps the dialog open.

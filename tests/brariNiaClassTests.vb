@@ -16,8 +16,7 @@ Public Class brariNiaClassTests
                          Assert.Equal("Speichern", f.btnOK.Text)
                          EditorBox(f).AppendText(" neu")
                      End Sub),
-            OnEditor(Sub(f) f.btnOK.PerformClick()),
-            Answer("Yes"))
+            OnEditor(Sub(f) f.btnOK.PerformClick()))
         Assert.True(editor.DialogResultOk)
         Assert.Equal("alt neu", editor.Text)
     End Sub
