@@ -292,7 +292,10 @@ Friend Class frmNavEditorTest
                     Exit For
                 End If
             Next
+            g2.Dispose()
         End If
+        backbuffer.Dispose()
+        g.Dispose()
         If charwidth = 7 Then
             charwidth = 8
         End If
