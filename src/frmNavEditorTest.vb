@@ -146,7 +146,7 @@ Friend Class frmNavEditorTest
     End Sub
 
 
-    Private Sub txtTextbox_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) _
+    Private Sub txtRichTextBox_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) _
         Handles txtRichTextBox.TextChanged
         ' Any edit sets the shared flag, and nothing in this form clears it.
         Me.myNavPad.TextChanged = True
@@ -182,7 +182,7 @@ Friend Class frmNavEditorTest
         Me.TheRichTextBox.SelectAll()
     End Sub
 
-    Private Sub txtTextbox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtRichTextBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
 
         Try
 
@@ -197,7 +197,7 @@ Friend Class frmNavEditorTest
         End Try
     End Sub
 
-    Private Sub frmNavEditor_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) _
+    Private Sub txtRichTextBox_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) _
             Handles txtRichTextBox.KeyUp
 
         If e.KeyCode = Keys.Escape Then
