@@ -26,9 +26,9 @@ Friend Class frmNavEditorTest
 
         ' Fügen Sie Initialisierungen nach dem InitializeComponent()-Aufruf hinzu.
         Me.myNavPad = pNavPad
-        ' A Nothing text leaves the box at its designer default instead of failing on ToString.
+        ' A Nothing text leaves the box at its designer default.
         If pNavPad.Text IsNot Nothing Then
-            Me.TheRichTextBox.Text = Me.myNavPad.Text.ToString()
+            Me.TheRichTextBox.Text = Me.myNavPad.Text
         End If
 
         Me.SetStatusBar()
@@ -361,9 +361,9 @@ Friend Class frmNavEditorTest
 
         ' Only a plain Ctrl+V is caught. Handled stops the box's own paste, so formatting from the
         ' clipboard is dropped.
-        If e.Modifiers = Keys.Control AndAlso e.KeyCode.ToString = "V" Then
+        If e.Modifiers = Keys.Control AndAlso e.KeyCode = Keys.V Then
             ' check for plaintext
-            Me.txtRichTextBox.Paste(DataFormats.GetFormat("Text"))
+            Me.txtRichTextBox.Paste(DataFormats.GetFormat(DataFormats.Text))
             e.Handled = True
         End If
 
