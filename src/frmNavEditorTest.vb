@@ -35,8 +35,6 @@ Friend Class frmNavEditorTest
         Me.btnOK.Text = Me.myNavPad.OkButtonText
         Me.btnCancel.Text = Me.myNavPad.CancelButtonText
         Me.TheRichTextBox.Font = Me.myNavPad.Font
-        ' Testen
-        Me.TheRichTextBox.Font = Me.myNavPad.Font
         ' Any value of zero or less turns the limit off, and DrawMaxLine then hides pnlMaxLine.
         ' The setter also pushes the value into the text box and refreshes the status bar.
         Me.MaxCharLength = -1
@@ -62,7 +60,7 @@ Friend Class frmNavEditorTest
             Else
                 Me.lblStatus.Text = Me.lblStatus.Text & String.Format(", verfügbar {0}", rest)
             End If
-            If TheRichTextBox.MaxCharLengthPerLine - akt_zeilenposition < 0 Then
+            If rest < 0 Then
                 Me.tsslReachMax.Visible = True
             End If
 
@@ -325,13 +323,8 @@ Friend Class frmNavEditorTest
         End If
         markLeft += 3
 
-        Dim line_height As Integer = 0
-        Dim markTop As Integer = 0
-
-        line_height = Me.TheRichTextBox.Height - markTop
-
-        Me.pnlMaxLine.Location = New Point(markLeft, markTop)
-        Me.pnlMaxLine.Height = line_height
+        Me.pnlMaxLine.Location = New Point(markLeft, 0)
+        Me.pnlMaxLine.Height = Me.TheRichTextBox.Height
         Me.pnlMaxLine.Visible = True
 
     End Sub
